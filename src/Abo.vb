@@ -710,7 +710,7 @@ Public Class Abo
         ' leaves the combo unchanged.
         sender.tag = Clipboard.GetText()
         If sender.tag.ToString <> 0 Then
-            ComboBox_Besitzer.SelectedValue = sender.tag
+            ComboBox_Besitzer.SelectedValue = CInt(sender.tag)
         End If
     End Sub
 
@@ -808,7 +808,7 @@ Public Class Abo
 
         Dim _Pferdepass As String = "N"
         Dim _Kaution_bezahlt As String = "N"
-        Dim _Ansechpartner As String = 0
+        Dim _Ansechpartner As Int32 = 0
 
         DBconnect()
 
