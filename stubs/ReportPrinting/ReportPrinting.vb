@@ -71,7 +71,8 @@ Public Class ReportColumn
 End Class
 
 ''' <summary>
-''' The rows of a DataView in the given columns, widths in inches, cell text wrapped.
+''' The rows of a DataView in the given columns, widths in inches (narrowed together to the page
+''' width where they are wider), cell text wrapped.
 ''' </summary>
 Public Class ReportTable
     Public View As DataView
@@ -79,11 +80,12 @@ Public Class ReportTable
     Public OuterPen As Pen
     Public InnerPenRow As Pen
     Friend NextRow As Integer
+    Private widths As Single()
 
     Private Function RowHeight(ByVal g As Graphics, ByVal texts As String(), ByVal font As Font) As Single
         Dim h As Single = font.GetHeight(g)
         For i As Integer = 0 To Columns.Count - 1
-            h = Math.Max(h, g.MeasureString(texts(i), font, CInt(Columns(i).Width * 100)).Height)
+            h = Math.Max(h, g.MeasureString(texts(i), font, CInt(widths(i)) - 4).Height)
         Next
         Return h + 4
     End Function
@@ -92,10 +94,10 @@ Public Class ReportTable
         Dim font As Font = style.GetFont()
         Dim h As Single = RowHeight(g, texts, font)
         Dim x As Single = left
-        If style.BackgroundBrush IsNot Nothing Then g.FillRectangle(style.BackgroundBrush, left, top, Columns.Sum(Function(c) c.Width * 100), h)
+        If style.BackgroundBrush IsNot Nothing Then g.FillRectangle(style.BackgroundBrush, left, top, widths.Sum(), h)
         For i As Integer = 0 To Columns.Count - 1
-            g.DrawString(texts(i), font, Brushes.Black, New RectangleF(x + 2, top + 2, Columns(i).Width * 100 - 4, h))
-            x += Columns(i).Width * 100
+            g.DrawString(texts(i), font, Brushes.Black, New RectangleF(x + 2, top + 2, widths(i) - 4, h))
+            x += widths(i)
         Next
         Return h
     End Function
@@ -103,18 +105,19 @@ Public Class ReportTable
     ''' <summary>
     ''' Draws the column headers and as many rows as fit above bottom; returns the height used.
     ''' </summary>
-    Public Function Draw(ByVal g As Graphics, ByVal left As Single, ByVal top As Single, ByVal bottom As Single) As Single
+    Public Function Draw(ByVal g As Graphics, ByVal left As Single, ByVal top As Single, ByVal bottom As Single, ByVal pageWidth As Single) As Single
+        Dim scale As Single = Math.Min(1, pageWidth / (Columns.Sum(Function(c) c.Width) * 100))
+        widths = Columns.Select(Function(c) c.Width * 100 * scale).ToArray()
         Dim y As Single = top + DrawRow(g, left, top, Columns.Select(Function(c) c.Header).ToArray(), TextStyle.TableHeader)
-        Dim width As Single = Columns.Sum(Function(c) c.Width * 100)
         While NextRow < View.Count
             Dim row As DataRowView = View(NextRow)
             Dim texts As String() = Columns.Select(Function(c) If(View.Table.Columns.Contains(c.Field), row(c.Field).ToString(), "")).ToArray()
             If y + RowHeight(g, texts, TextStyle.TableRow.GetFont()) > bottom Then Exit While
-            If InnerPenRow IsNot Nothing Then g.DrawLine(InnerPenRow, left, y, left + width, y)
+            If InnerPenRow IsNot Nothing Then g.DrawLine(InnerPenRow, left, y, left + widths.Sum(), y)
             y += DrawRow(g, left, y, texts, TextStyle.TableRow)
             NextRow += 1
         End While
-        If OuterPen IsNot Nothing Then g.DrawRectangle(OuterPen, left, top, width, y - top)
+        If OuterPen IsNot Nothing Then g.DrawRectangle(OuterPen, left, top, widths.Sum(), y - top)
         Return y - top
     End Function
 End Class
@@ -158,7 +161,7 @@ Public Class ReportDocument
         e.HasMorePages = False
         If Body Is Nothing Then Exit Sub
         For Each table As ReportTable In Body.Items
-            If table.NextRow < table.View.Count Or page = 1 Then top += table.Draw(g, area.Left, top, bottom) + 8
+            If table.NextRow < table.View.Count Or page = 1 Then top += table.Draw(g, area.Left, top, bottom, area.Width) + 8
             If table.NextRow < table.View.Count Then
                 e.HasMorePages = True
                 Exit Sub
@@ -211,5 +214,28 @@ Public Class ReportBuilder
 
     Public Sub FinishLinearLayout()
         document.Body = layout
+    End Sub
+End Class
+
+''' <summary>
+''' Prints each page to an image (100 dpi, one pixel per hundredth of an inch), for a machine
+''' without a printer.
+''' </summary>
+Public Class ImagePrintController
+    Inherits PrintController
+
+    Public ReadOnly Pages As New List(Of Bitmap)
+
+    Public Overrides Function OnStartPage(ByVal document As PrintDocument, ByVal e As PrintPageEventArgs) As Graphics
+        Dim page As New Bitmap(e.PageBounds.Width, e.PageBounds.Height)
+        page.SetResolution(100, 100)
+        Pages.Add(page)
+        Dim g As Graphics = Graphics.FromImage(page)
+        g.Clear(Color.White)
+        Return g
+    End Function
+
+    Public Overrides Sub OnEndPage(ByVal document As PrintDocument, ByVal e As PrintPageEventArgs)
+        e.Graphics.Dispose()
     End Sub
 End Class

@@ -19,7 +19,7 @@ Public Module Umgebung
     ''' <summary>
     ''' A licence file of the given type, accepted through the SA_Tools stand-in's test switch.
     ''' </summary>
-    Public Sub Lizenz(ByVal typ As Integer, Optional ByVal nummer As String = "DEMO-4711")
+    Public Sub LizenzDatei(ByVal typ As Integer, Optional ByVal nummer As String = "DEMO-4711")
         IO.File.WriteAllLines(LizenzPfad, {typ.ToString(), "31.12.2027", nummer, "Reitstall Sonnenhof", Convert.ToBase64String(Key), Convert.ToBase64String(Salt)})
         LicenseAuthorization.NurFuerTests_LizenzAnnehmen = True
     End Sub
@@ -90,7 +90,7 @@ Public Module Umgebung
     ''' A fresh SQLite database from the schema, the ini pointing at it, a licence of type 0.
     ''' </summary>
     Public Sub SQLiteDatenbank()
-        Lizenz(0)
+        LizenzDatei(0)
         IO.File.WriteAllBytes(DbPfad, {})
         Ini("[DatabasepathSQLITE]", "Path=" & DbPfad)
         Befüllen()
