@@ -144,11 +144,16 @@ Public Class AboTests
 
     <Fact>
     Public Sub Besitzer_aus_der_Kontaktauswahl_und_Kontaktkarte()
+        Dim antwort As DialogResult = DialogResult.Cancel
         Using karte As New Karte, dialoge As New Dialoge(
             Function(f)
                 CType(f, CRM.Kontakte_Auswahl).TextBox_ID.Text = "1"
-                Return DialogResult.OK
+                Return antwort
             End Function)
+            karte.Abo.Button_Auswahl_Besitzer.PerformClick()
+            Assert.Equal(2, karte.Abo.ComboBox_Besitzer.SelectedValue)
+
+            antwort = DialogResult.OK
             karte.Abo.Button_Auswahl_Besitzer.PerformClick()
             Assert.Equal(1, karte.Abo.ComboBox_Besitzer.SelectedValue)
             Assert.Equal("1;J;Box 3;lange Bemerkung;N;GAG-7", Extras())
