@@ -608,6 +608,10 @@ Public Class Abo
     End Sub
 
     Private Sub Button_Zähler_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Button_Zähler.Click
+        If UserRechteString(42) = "N" Then
+            MessageBox.Show("Sie besitzen hierfür keine Benutzerrechte!", "Hinweis", MessageBoxButtons.OK, MessageBoxIcon.Information)
+            Exit Sub
+        End If
         DBconnect()
         ' The stored value is one below the entered number: entering 1000 stores "999". The UPDATE
         ' has no WHERE, so it applies to every row in Rechnung.
@@ -706,11 +710,12 @@ Public Class Abo
         Dim K_auswahl As New Kontakte_Auswahl()
         K_auswahl.Status = 1
         K_auswahl.ShowDialog()
-        ' The chosen ID is taken from the clipboard text after the dialog closes. A text of "0"
-        ' leaves the combo unchanged.
+        ' The chosen ID is taken from the clipboard text after the dialog closes. A text of "0",
+        ' or one that is no number, leaves the combo unchanged.
         sender.tag = Clipboard.GetText()
-        If sender.tag.ToString <> 0 Then
-            ComboBox_Besitzer.SelectedValue = CInt(sender.tag)
+        Dim gewählt As Integer
+        If Integer.TryParse(sender.tag.ToString, gewählt) AndAlso gewählt <> 0 Then
+            ComboBox_Besitzer.SelectedValue = gewählt
         End If
     End Sub
 
@@ -719,8 +724,8 @@ Public Class Abo
         Dim Fenster As New Kontakt
 
         ID_Kontakt = ComboBox_Besitzer.SelectedValue
-        ' The contact card opens only when a contact name is shown.
-        If ComboBox_Besitzer.Text <> String.Empty Then
+        ' The contact card opens only when a contact name is shown, not for the placeholder row.
+        If ComboBox_Besitzer.Text <> String.Empty AndAlso ID_Kontakt <> 0 Then
             Fenster.id(ID_Kontakt)
             Fenster.Show()
             Fenster.KontaktDetails()
@@ -827,7 +832,7 @@ Public Class Abo
             While reader.Read
 
 
-                eingabe2 = reader.Item("PlugInString")
+                eingabe2 = reader.Item("PlugInString").ToString
             End While
 
 

@@ -88,10 +88,10 @@ Public Class DBinterface
     Dim reader3mysql As MySqlDataReader
 
     'Parameter für Commands und Prepared Statements
-    Dim prmMySQL 'value auch hier!
-    Dim prm2MySQL 'value auch hier!
-    Dim prm3MySQL 'value auch hier!
-    Dim prm4MySQL 'value auch hier!
+    Dim prmMySQL As New MySqlParameter
+    Dim prm2MySQL As New MySqlParameter
+    Dim prm3MySQL As New MySqlParameter
+    Dim prm4MySQL As New MySqlParameter
 
 
     Public MySQLDatenbank As String = "Data Source=127.0.0.1;Database=EquusCRM;UID=root;"

@@ -145,9 +145,8 @@ Public Class Drucken_Beritt_Liste
                         ' Terminart is overwritten for every row, so after printing it holds the
                         ' type of the last appointment read, not the value the caller set.
                         Terminart = reader.Item("Terminart")
-                        ' A NULL Ort cannot be assigned to the String and throws; the Catch below
-                        ' then shows the message, and the rows added so far are still returned.
-                        ort = reader.Item("Ort")
+                        ' A NULL Ort gives an empty text.
+                        ort = reader.Item("Ort").ToString
                         termin_liste_teilnehmer_kontakte = terminInfo.Termin_Auflistung_Kontakte_zu_einem_Termin(rowid)
                         termin_liste_teilnehmer_pferde = terminInfo.Termin_Auflistung_Pferde_zu_einem_Termin(rowid)
                         Select Case Terminart

@@ -227,7 +227,7 @@ Module Funktionen
             AddMailParam(sAllParam, "subject=" & sSubject)
         End If
         If sBody.Length > 0 Then
-            AddMailParam(sAllParam, "body=" & sBody.Replace(vbLf, "%0d").Replace(vbCr, "%0a"))
+            AddMailParam(sAllParam, "body=" & sBody.Replace(vbCr, "%0d").Replace(vbLf, "%0a"))
         End If
         System.Diagnostics.Process.Start("mailto: " & sRecipient & sAllParam)
     End Function
@@ -309,15 +309,16 @@ Module Funktionen
     Public Function ConvertBMP(ByVal BMPFullPath As String, ByVal imgFormat As System.Drawing.Imaging.ImageFormat) As Boolean
 
         Try
-            Dim bmp As New Bitmap(BMPFullPath)
-            Dim saveImagePath As String = IO.Path.GetDirectoryName(BMPFullPath)
-            ' The output goes next to the source with the same base name and the format name as
-            ' extension, e.g. "C:\a\pic.bmp" with ImageFormat.Jpeg gives "C:\a\pic.Jpeg". Any
-            ' failure, including an unreadable source, returns False.
-            saveImagePath = IO.Path.Combine(saveImagePath, IO.Path.GetFileNameWithoutExtension(BMPFullPath))
-            saveImagePath &= "." & imgFormat.ToString
-            bmp.Save(saveImagePath, imgFormat)
-            Return True
+            Using bmp As New Bitmap(BMPFullPath)
+                Dim saveImagePath As String = IO.Path.GetDirectoryName(BMPFullPath)
+                ' The output goes next to the source with the same base name and the format name as
+                ' extension, e.g. "C:\a\pic.bmp" with ImageFormat.Jpeg gives "C:\a\pic.Jpeg". Any
+                ' failure, including an unreadable source, returns False.
+                saveImagePath = IO.Path.Combine(saveImagePath, IO.Path.GetFileNameWithoutExtension(BMPFullPath))
+                saveImagePath &= "." & imgFormat.ToString
+                bmp.Save(saveImagePath, imgFormat)
+                Return True
+            End Using
         Catch
             Return False
         End Try

@@ -116,9 +116,12 @@ Public Class AboTests
             karte.Abo.Button3.PerformClick()
             Doppelklick(karte.Abo.DataGrid_Postenliste, 0)
             karte.Abo.PostenLöschenToolStripMenuItem.PerformClick()
-            Assert.Equal(Enumerable.Repeat("Hinweis: Sie besitzen hierfür keine Benutzerrechte!", 4), dialoge.Texte)
+            karte.Abo.Button_Zähler.Visible = True
+            karte.Abo.Button_Zähler.PerformClick()
+            Assert.Equal(Enumerable.Repeat("Hinweis: Sie besitzen hierfür keine Benutzerrechte!", 5), dialoge.Texte)
             Assert.Equal("2;J;Box 3;lange Bemerkung;N;GAG-7", Extras())
             Assert.Equal(4L, Sql("SELECT COUNT(*) FROM Posten_Auto"))
+            Assert.Equal(5L, Sql("SELECT Nummer FROM Rechnung"))
         End Using
     End Sub
 
@@ -144,12 +147,18 @@ Public Class AboTests
 
     <Fact>
     Public Sub Besitzer_aus_der_Kontaktauswahl_und_Kontaktkarte()
-        Dim antwort As DialogResult = DialogResult.Cancel
+        Dim antwort As DialogResult = DialogResult.OK
+        Dim eingabe = "kein"
         Using karte As New Karte, dialoge As New Dialoge(
             Function(f)
-                CType(f, CRM.Kontakte_Auswahl).TextBox_ID.Text = "1"
+                CType(f, CRM.Kontakte_Auswahl).TextBox_ID.Text = eingabe
                 Return antwort
             End Function)
+            karte.Abo.Button_Auswahl_Besitzer.PerformClick()
+            Assert.Equal(2, karte.Abo.ComboBox_Besitzer.SelectedValue)
+
+            eingabe = "1"
+            antwort = DialogResult.Cancel
             karte.Abo.Button_Auswahl_Besitzer.PerformClick()
             Assert.Equal(2, karte.Abo.ComboBox_Besitzer.SelectedValue)
 

@@ -70,6 +70,7 @@ Public Class LizenzTests
         Dim db As New DBinterface
         Assert.IsType(Of MySqlConnection)(db.Connection_2())
         Assert.IsType(Of MySqlCommand)(db.Command_3())
+        Assert.IsType(Of MySqlParameter)(db.param2())
         Assert.Equal("Data Source=db.local;Database=crm;UID=stall;Password=geheim;", db.Datenbankstring())
         Ini()
         Assert.Equal("Data Source=localhost;Database=equuscrm;UID=root;Password=;", db.Datenbankstring())
