@@ -133,7 +133,7 @@ Public Class Abo
         DataGrid_Postenliste.ColumnCount = 10                      ' Anzahl der zu verwendeten Spalten
         With DataGrid_Postenliste
             .ColumnHeadersBorderStyle = DataGridViewHeaderBorderStyle.None
-            .RowHeadersVisible = 0
+            .RowHeadersVisible = False
             .DefaultCellStyle.WrapMode = DataGridViewTriState.True
 
             ' Column 0 holds ID_PA and stays hidden. The delete and double-click handlers read
@@ -688,11 +688,11 @@ Public Class Abo
         Fenster.ComboBox_Kontakt.SelectedIndex = 0
         Fenster.ComboBox_Buchungsart.SelectedIndex = 0
         Fenster.ComboBox_Fälligkeit.SelectedIndex = 0
-        Fenster.Button_Artikel_wählen.Visible = 0
-        Fenster.CheckBox_Auto_Posten.Enabled = 0
+        Fenster.Button_Artikel_wählen.Visible = False
+        Fenster.CheckBox_Auto_Posten.Enabled = False
         Fenster.ComboBox_Fälligkeit.Enabled = False
-        Fenster.ToolStripButton_Buchen.Visible = 0
-        Fenster.ToolStripSeparator1.Visible = 0
+        Fenster.ToolStripButton_Buchen.Visible = False
+        Fenster.ToolStripSeparator1.Visible = False
         ' Titel des Auftrages ändern
         Fenster.Text = "Terminierten Artikelposten ändern"
         ' After the dialog closes, the list is reloaded to show the changes.
