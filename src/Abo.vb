@@ -662,7 +662,7 @@ Public Class Abo
     ''' <summary>
     ''' Switches between listing current items only and listing ended items as well.
     ''' </summary>
-    Private Sub CheckBox1_CheckedChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles CheckBox_Alle.CheckedChanged
+    Private Sub CheckBox_Alle_CheckedChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles CheckBox_Alle.CheckedChanged
         LadePostenAutoListe()
     End Sub
 
@@ -813,7 +813,7 @@ Public Class Abo
 
         Dim _Pferdepass As String = "N"
         Dim _Kaution_bezahlt As String = "N"
-        Dim _Ansechpartner As Int32 = 0
+        Dim _Besitzer_ID_Kontakt As Int32 = 0
 
         DBconnect()
 
@@ -848,11 +848,11 @@ Public Class Abo
                 ' deposit, but TextBox_Bemerkung keeps what was already read.
                 Dim felder As String() = eingabe2.Split(";")
 
-                _Ansechpartner = felder(0)
+                _Besitzer_ID_Kontakt = felder(0)
                 _Pferdepass = felder(1)
                 ' The value 0 selects the "Bitte wählen" row that BindCombo_Kontakte inserts
                 ' first. An ID outside the listed contacts leaves no match.
-                ComboBox_Besitzer.SelectedValue = _Ansechpartner
+                ComboBox_Besitzer.SelectedValue = _Besitzer_ID_Kontakt
                 TextBox_Bemerkung.Text = felder(2)
                 RichTextBox_Bemerkungen.Text = felder(3)
                 _Kaution_bezahlt = felder(4)

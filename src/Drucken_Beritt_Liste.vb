@@ -123,7 +123,7 @@ Public Class Drucken_Beritt_Liste
         Dim termin_liste_teilnehmer_pferde As String
         Dim ort As String
         Dim teilnehmer As String
-        Dim datumstunde As String
+        Dim reitlehrer_bereiter As String
 
         Dim terminInfo As New TerminInfo
         Dim reitstundeninfo As New ReitstundenInfo
@@ -155,18 +155,18 @@ Public Class Drucken_Beritt_Liste
                                 termin_liste_teilnehmer_kontakte = terminInfo.Termin_Auflistung_Kontakte_zu_einem_Termin(rowid)
                                 termin_liste_teilnehmer_pferde = terminInfo.Termin_Auflistung_Pferde_zu_einem_Termin(rowid)
                                 teilnehmer = reitstundeninfo.Get_Teilnehmer(rowid)
-                                datumstunde = reitstundeninfo.Get_Reitlehrer_Bereiter(rowid)
+                                reitlehrer_bereiter = reitstundeninfo.Get_Reitlehrer_Bereiter(rowid)
                                 ' Ein Termin Personen - und Pferde Liste für Reitstunde anzeigen
-                                .Add(reader.Item("Datum"), reader.Item("Zeit") & " - " & reader.Item("ZeitEnde"), reader.Item("Betreff") & vbNewLine & ort & vbNewLine & "Reitlehrer: " & datumstunde & vbNewLine & teilnehmer)
+                                .Add(reader.Item("Datum"), reader.Item("Zeit") & " - " & reader.Item("ZeitEnde"), reader.Item("Betreff") & vbNewLine & ort & vbNewLine & "Reitlehrer: " & reitlehrer_bereiter & vbNewLine & teilnehmer)
 
                             '##### Beritt #####
                             Case 11
                                 termin_liste_teilnehmer_kontakte = terminInfo.Termin_Auflistung_Kontakte_zu_einem_Termin(rowid)
                                 termin_liste_teilnehmer_pferde = terminInfo.Termin_Auflistung_Pferde_zu_einem_Termin(rowid)
                                 teilnehmer = reitstundeninfo.Get_Teilnehmer_Beritt(rowid)
-                                datumstunde = reitstundeninfo.Get_Reitlehrer_Bereiter(rowid)
+                                reitlehrer_bereiter = reitstundeninfo.Get_Reitlehrer_Bereiter(rowid)
                                 ' Ein Termin Personen - und Pferde Liste für Beritt anzeigen
-                                .Add(reader.Item("Datum"), reader.Item("Zeit") & " - " & reader.Item("ZeitEnde"), reader.Item("Betreff") & vbNewLine & ort & vbNewLine & "Ausbilder: " & datumstunde & vbNewLine & teilnehmer)
+                                .Add(reader.Item("Datum"), reader.Item("Zeit") & " - " & reader.Item("ZeitEnde"), reader.Item("Betreff") & vbNewLine & ort & vbNewLine & "Ausbilder: " & reitlehrer_bereiter & vbNewLine & teilnehmer)
 
                             Case Else
                                 termin_liste_teilnehmer_kontakte = terminInfo.Termin_Auflistung_Kontakte_zu_einem_Termin(rowid)
