@@ -213,7 +213,7 @@ Public Class Abo
             ' @endet exists only in the filtered query, so the parameter is added only in that
             ' case.
             If CheckBox_Alle.Checked = False Then
-                SetParameter(cmd, "@endet", CStr(GetTimestamp(Date.Today.ToShortDateString)))
+                SetParameter(cmd, "@endet", GetTimestamp(Date.Today))
             End If
             reader = cmd.ExecuteReader
             Dim rows As DataGridViewRowCollection = DataGrid_Postenliste.Rows
@@ -328,12 +328,10 @@ Public Class Abo
             conn.Close()
         End Try
 
-        Dim betrag_gesamt As Double
-        betrag_gesamt = gesamt
         ' The total is formatted as German currency, then the symbol and spaces are removed, so
         ' 1234.5 shows as "1.234,50".
         Dim cultureinfo_1 As New Globalization.CultureInfo("de-DE")
-        Dim CurrencyString_GESAMT As String = betrag_gesamt.ToString("C", cultureinfo_1)
+        Dim CurrencyString_GESAMT As String = gesamt.ToString("C", cultureinfo_1)
         CurrencyString_GESAMT = CurrencyString_GESAMT.Replace("€", "")
         CurrencyString_GESAMT = CurrencyString_GESAMT.Replace(" ", "")
         Label_Gesamt.Text = CurrencyString_GESAMT

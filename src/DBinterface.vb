@@ -108,10 +108,8 @@ Public Class DBinterface
     ''' </summary>
     Public Function DatabaseID() As Integer
         '1= SQL Server, 0= SQLite, 3= MySQL
-        Dim Datenbank As Integer
         Dim Lizenzcheck As New Lizenz
-        Datenbank = Lizenzcheck.LizenzTyp
-        Return Datenbank
+        Return Lizenzcheck.LizenzTyp
     End Function
 
     ''' <summary>
