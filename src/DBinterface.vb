@@ -39,9 +39,9 @@ Public Class DBinterface
     Dim cmd3SQLite As New System.Data.SQLite.SQLiteCommand
 
     'Alle  Data Reader-Objekte
-    Dim readerSQLite() As System.Data.SQLite.SQLiteDataReader
-    Dim reader2SQLite() As System.Data.SQLite.SQLiteDataReader
-    Dim reader3SQLite() As System.Data.SQLite.SQLiteDataReader
+    Dim readerSQLite As System.Data.SQLite.SQLiteDataReader
+    Dim reader2SQLite As System.Data.SQLite.SQLiteDataReader
+    Dim reader3SQLite As System.Data.SQLite.SQLiteDataReader
 
     'Parameter für Commands und Prepared Statements
     Dim prmSQLite As New System.Data.SQLite.SQLiteParameter
@@ -60,9 +60,9 @@ Public Class DBinterface
     Dim cmd3SQL As New System.Data.SqlClient.SqlCommand
 
     'Alle Data Reader-Objekte
-    Dim readerSQL() As System.Data.SqlClient.SqlDataReader
-    Dim reader2SQL() As System.Data.SqlClient.SqlDataReader
-    Dim reader3SQL() As System.Data.SqlClient.SqlDataReader
+    Dim readerSQL As System.Data.SqlClient.SqlDataReader
+    Dim reader2SQL As System.Data.SqlClient.SqlDataReader
+    Dim reader3SQL As System.Data.SqlClient.SqlDataReader
 
     'Parameter für Commands und Prepared Statements
     Dim prmSQL As New System.Data.SqlClient.SqlParameter
